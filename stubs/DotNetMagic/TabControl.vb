@@ -1,18 +1,15 @@
 ' Stand-in for Crownwood.DotNetMagic.Controls.TabControl (commercial, not to be had here): only the
-' selected page shows, filling the control, and selecting a page raises SelectionChanged. A tab
-' strip of page titles is drawn at the top unless HideTabsMode is HideAlways.
+' selected page shows, filling the control, and selecting a page raises SelectionChanged. No tab
+' strip is drawn: the wizard hides it (HideAlways) and moves between pages with its own buttons.
 Namespace Controls
     Public Enum HideTabsModes
-        ShowAlways
         HideAlways
     End Enum
 
     Public Class TabControl
         Inherits Control
 
-        Private Const StripHeight As Integer = 22
         Private m_SelectedTab As TabPage
-        Private m_HideTabsMode As HideTabsModes = HideTabsModes.ShowAlways
 
         Public Event SelectionChanged(ByVal sender As TabControl, ByVal oldPage As TabPage, ByVal newPage As TabPage)
 
@@ -23,15 +20,6 @@ Namespace Controls
         Public Property TextTips As Boolean
 
         Public Property HideTabsMode As HideTabsModes
-            Get
-                Return m_HideTabsMode
-            End Get
-            Set(ByVal value As HideTabsModes)
-                m_HideTabsMode = value
-                PerformLayout()
-                Invalidate()
-            End Set
-        End Property
 
         Public Property SelectedTab As TabPage
             Get
@@ -45,7 +33,6 @@ Namespace Controls
                     page.Visible = page.Selected
                 Next
                 PerformLayout()
-                Invalidate()
                 RaiseEvent SelectionChanged(Me, oldPage, value)
             End Set
         End Property
@@ -59,44 +46,10 @@ Namespace Controls
             End Set
         End Property
 
-        Private ReadOnly Property StripShown As Boolean
-            Get
-                Return m_HideTabsMode <> HideTabsModes.HideAlways
-            End Get
-        End Property
-
         Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
             MyBase.OnLayout(levent)
-            Dim top As Integer = If(StripShown, StripHeight, 0)
             For Each page As TabPage In TabPages
-                page.Bounds = New Rectangle(0, top, Width, Math.Max(0, Height - top))
-            Next
-        End Sub
-
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            MyBase.OnPaint(e)
-            If Not StripShown Then Return
-            Dim x As Integer = 0
-            For Each page As TabPage In TabPages
-                Dim w As Integer = TextRenderer.MeasureText(page.Title, Font).Width + 12
-                Dim r As New Rectangle(x, 0, w, StripHeight - 1)
-                If page Is m_SelectedTab Then e.Graphics.FillRectangle(SystemBrushes.ControlLightLight, r)
-                e.Graphics.DrawRectangle(SystemPens.ControlDark, r)
-                TextRenderer.DrawText(e.Graphics, page.Title, Font, r, ForeColor)
-                x += w
-            Next
-        End Sub
-
-        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
-            If Not StripShown OrElse e.Y >= StripHeight Then Return
-            Dim x As Integer = 0
-            For Each page As TabPage In TabPages
-                x += TextRenderer.MeasureText(page.Title, Font).Width + 12
-                If e.X < x Then
-                    SelectedTab = page
-                    Return
-                End If
+                page.Bounds = ClientRectangle
             Next
         End Sub
     End Class
