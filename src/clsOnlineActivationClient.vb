@@ -27,7 +27,7 @@ Public Class clsOnlineActivationClient
             actURL = ActivationURL
             wClient = New System.Net.WebClient
             ProdTitle = ProdTitle.Replace("&", "_")
-            Res = wClient.DownloadData(actURL & "?ProdKey=" & ProdKey & "&ProdTitle=" & ProdTitle & "&EditionCode=" & EditionCode & "&SerialNumbers=" & SerialNumbers & "&UserEmail=" & UserEmail & "&UserFName=" & UserFName & "&UserSName=" & UserSName & "&ComputerName=" & My.Computer.Name & "&IsDblCheck=" & IsDblCheck.ToString & "&PastMonths=" & PastMonths)
+            Res = wClient.DownloadData(actURL & "?ProdKey=" & Net.WebUtility.UrlEncode(ProdKey) & "&ProdTitle=" & Net.WebUtility.UrlEncode(ProdTitle) & "&EditionCode=" & Net.WebUtility.UrlEncode(EditionCode) & "&SerialNumbers=" & Net.WebUtility.UrlEncode(SerialNumbers) & "&UserEmail=" & Net.WebUtility.UrlEncode(UserEmail) & "&UserFName=" & Net.WebUtility.UrlEncode(UserFName) & "&UserSName=" & Net.WebUtility.UrlEncode(UserSName) & "&ComputerName=" & Net.WebUtility.UrlEncode(My.Computer.Name) & "&IsDblCheck=" & IsDblCheck.ToString & "&PastMonths=" & Net.WebUtility.UrlEncode(PastMonths))
             If IsDblCheck = False Then m_ProgressBar1.Value = 40
             m_QueryResultXML = Trim(System.Text.Encoding.ASCII.GetString(Res))
             If IsDblCheck = False Then m_ProgressBar1.Value = 50
@@ -45,8 +45,8 @@ Public Class clsOnlineActivationClient
         Try
             actURL = ActivationURL2
             wClient = New System.Net.WebClient
-            Res = wClient.DownloadData(actURL & "?TblName=" & TblName & "&CopyLicenseID=" & CopyLicenseID & "&LicInfoID=" & LicInfoID & "&SerialNumbers=" & _
-                                           SerialNumbers & "&UserEmail=" & UserEmail & "&UserFName=" & UserFName & "&UserSName=" & UserSName & "&ComputerName=" & My.Computer.Name)
+            Res = wClient.DownloadData(actURL & "?TblName=" & Net.WebUtility.UrlEncode(TblName) & "&CopyLicenseID=" & Net.WebUtility.UrlEncode(CopyLicenseID) & "&LicInfoID=" & LicInfoID & "&SerialNumbers=" & _
+                                           Net.WebUtility.UrlEncode(SerialNumbers) & "&UserEmail=" & Net.WebUtility.UrlEncode(UserEmail) & "&UserFName=" & Net.WebUtility.UrlEncode(UserFName) & "&UserSName=" & Net.WebUtility.UrlEncode(UserSName) & "&ComputerName=" & Net.WebUtility.UrlEncode(My.Computer.Name))
             m_ProgressBar1.Value = 40
             m_QueryResultXML = Trim(System.Text.Encoding.ASCII.GetString(Res))
             m_ProgressBar1.Value = 50
