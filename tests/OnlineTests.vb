@@ -1,4 +1,5 @@
-' These reach the activation server stand-in through http_proxy, as the README's test command sets it.
+' The first two reach the activation server stand-in through http_proxy, as the README's test command sets it;
+' the third puts its own capturing proxy in its place.
 Public Class OnlineTests
 
     <Fact>
