@@ -349,7 +349,7 @@ Public Class frmActivationWizard
                 End If
 
                 Dim lvi As ListViewItem = LicInfoListView.CheckedItems(0)
-                ' Unboxes a copy of the CopyLicTblInfo that PopulateTemplateListView stored on the
+                ' Unboxes a copy of the CopyLicTblInfo that PopulateLicInfoListView stored on the
                 ' item.
                 Me.m_CopyLicTbl = CType(lvi.Tag, CopyLicTblInfo)
 
@@ -513,7 +513,7 @@ Public Class frmActivationWizard
                         m_QueryResultInst.xmlDoc.Save(m_AppPath & "\QueryResultXML.xml")
                         Me.WebBrowser1.Navigate(m_AppPath & "\QueryResultXML.xml")
                         ProgressBar1.Value = 80
-                        PopulateTemplateListView(m_QueryResultInst.xmlDoc)
+                        PopulateLicInfoListView(m_QueryResultInst.xmlDoc)
                         ProgressBar1.Value = 100
                         ' Holds the UI thread for two seconds with the bar full before the page
                         ' changes.
@@ -560,7 +560,7 @@ Public Class frmActivationWizard
     ''' missing element makes SelectSingleNode return Nothing, and a non-numeric or impossible date
     ''' throws. Either exception propagates to the Catch in Timer1_Tick.
     ''' </summary>
-    Private Sub PopulateTemplateListView(ByVal XmlDoc As Xml.XmlDocument)
+    Private Sub PopulateLicInfoListView(ByVal XmlDoc As Xml.XmlDocument)
 
         Dim lvi As ListViewItem
 
