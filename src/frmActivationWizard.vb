@@ -327,8 +327,7 @@ Public Class frmActivationWizard
                     ' shown in a read-only box.
                     Dim piracy As New clsPiracy
                     piracy.AppPath = m_AppPath
-                    Dim sA As String = piracy.GenerateSerialCode(m_PSettingsINI.ProductTitle)
-                    QuoteNoTextBox.Text = sA
+                    QuoteNoTextBox.Text = piracy.GenerateSerialCode(m_PSettingsINI.ProductTitle)
                     Me.TabControl1.SelectedTab = Me.TabControl1.TabPages("TelephoneProcess")
                 End If
             ElseIf currentTabTitle = "MultiLic" Then
@@ -474,8 +473,7 @@ Public Class frmActivationWizard
                                 ProdTitleTmp = ProdTitleTmp.Substring(0, ProdTitleTmp.Trim.Length - 10).Trim
                             End If
 
-                            Dim tmpStr As String = Strings.Right(ProdTitleTmp, 4)
-                            Dim tmpWholeInt As Short = Convert.ToInt16(tmpStr)
+                            Dim tmpWholeInt As Short = Convert.ToInt16(Strings.Right(ProdTitleTmp, 4))
                         Catch ex As Exception
                             ProdTitleHasVerID = False
                         End Try

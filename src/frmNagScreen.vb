@@ -46,12 +46,10 @@ Public Class frmNagScreen
 				'----   Strip Demo off ---
 				MyTitle = MyTitle.Substring(0, MyTitle.Trim.Length - 10).Trim
 			End If
-			Dim MyStr As String
 			' For "Ledger 2015" the last four characters "2015" parse, so the title becomes
 			' "Ledger " below; an ending such as "Pro" fails to convert and stays, though any demo
 			' cut already made is kept.
-			MyStr = Microsoft.VisualBasic.Right(MyTitle, 4)
-			MyVersion = Convert.ToInt16(MyStr)
+			MyVersion = Convert.ToInt16(Microsoft.VisualBasic.Right(MyTitle, 4))
 		Catch Any As Exception
 			ItsOK = False
 		End Try
