@@ -712,7 +712,7 @@ Public Class clsPSettingsINI
     Public Property UpdateCheckDate() As Date
         Get
             Dim strDay As String, strMonth As String, strYear As String
-            Dim dteFirstRun As Date
+            Dim dteUpdateCheck As Date
 
             Try
                 If String.IsNullOrEmpty(DecryptedINIFilePath) Then
@@ -724,8 +724,8 @@ Public Class clsPSettingsINI
                     If Not String.IsNullOrEmpty(strDay) And Not _
                     String.IsNullOrEmpty(strMonth) And _
                     Not String.IsNullOrEmpty(strYear) Then
-                        dteFirstRun = New Date(CInt(strYear), CInt(strMonth), CInt(strDay))
-                        Return dteFirstRun
+                        dteUpdateCheck = New Date(CInt(strYear), CInt(strMonth), CInt(strDay))
+                        Return dteUpdateCheck
                     Else
                         Return Nothing
                     End If
